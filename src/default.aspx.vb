@@ -1,0 +1,36 @@
+Imports System.Web.Configuration
+
+Public Class SurveyInfo
+    Inherits System.Web.UI.Page
+
+    ''' <summary>
+    ''' Any SiteMode other than 0 to 3 leaves both labels at their markup defaults.
+    ''' </summary>
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        ' A late-bound compare treats a missing SiteMode (Nothing) as 0, so a session without one
+        ' gets the invalid-code message.
+        If Session("SiteMode") = 0 Then
+            lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle")
+            ' Label.Text is rendered unencoded, so the <br/> tags act as markup.
+            lbl_SurveyInfoText.Text = "The agency code you have entered is not valid. <br/> <br/> If you are a New York City supportive housing provider and would like to complete the  " & WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle") & ", please contact: <br/> <br/> Survey Coordinator (coordinator@housingsurvey.example) <br/> <br/> or <br/> <br/> Survey Support (support@housingsurvey.example) "
+           
+        ElseIf Session("SiteMode") = 2 Then
+            lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle")
+            ' Only the Monday date comes from PIT_Date_Long; the Tuesday date is fixed text.
+            lbl_SurveyInfoText.Text = "Participating agencies will receive an email link to this survey on Monday, " & WebConfigurationManager.AppSettings("PIT_Date_Long") & ", and the survey will be active on Tuesday, February 9th. <br/> <br/>If you have any questions please contact: <br/> <br/>Survey Coordinator (coordinator@housingsurvey.example) <br/>  or <br/>  Survey Support (support@housingsurvey.example) "
+
+        ElseIf Session("SiteMode") = 1 Then
+            lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle")
+            lbl_SurveyInfoText.Text = "The survey is currently closed. <br/> <br/> If you have any questions please contact: <br/> <br/> Survey Coordinator (coordinator@housingsurvey.example) <br/>  or <br/>  Survey Support (support@housingsurvey.example) "
+
+        ElseIf Session("SiteMode") = 3 Then
+            lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle") & " - Site Maintenance"
+            lbl_SurveyInfoText.Text = "The site is currently undergoing maintenance.  Check back later to access the survey. "
+
+        End If
+
+
+    End Sub
+
+End Class
