@@ -1,0 +1,1 @@
+<%@ Application Language="C#" Inherits="HICPIT2.Global_asax" %>
