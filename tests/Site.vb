@@ -77,4 +77,16 @@ Public Class Visitor
         Next
         Return client.PostAsync(url, New FormUrlEncodedContent(values)).Result
     End Function
+
+    Public Function Register(name As String, Optional password As String = "secret1", Optional query As String = "") As HttpResponseMessage
+        Return Post("/Account/Register" & query, "ctl00$cp1$UserNameCtrl", name, "ctl00$cp1$Password", password, "ctl00$cp1$ConfirmPassword", password, "ctl00$cp1$RegisterButton", "Register")
+    End Function
+
+    Public Function SignedIn() As Boolean
+        Return Cookies.GetCookies(New Uri(SiteFixture.BaseUrl))(".AspNet.ApplicationCookie") IsNot Nothing
+    End Function
+
+    Public Shared Function NewName() As String
+        Return "u" & Guid.NewGuid().ToString("N").Substring(0, 12)
+    End Function
 End Class
