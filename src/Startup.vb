@@ -12,6 +12,8 @@ Public Class Startup
         })
         ' Holds the provider's identity between the provider callback and account linking.
         app.UseExternalSignInCookie("ExternalCookie")
+        ' The stand-in external sign-in service from stubs/.
+        app.Use(GetType(StandInSignInMiddleware), app, New StandInSignInOptions())
     End Sub
 
     Public Sub Configuration(app As IAppBuilder)

@@ -5,12 +5,12 @@ Imports Xunit
 Public Class AccountTests
     <Fact>
     Public Sub RegisterSignsInAndGoesHome()
-        Dim visitor = New Visitor()
-        Dim response = visitor.Register(Visitor.NewName())
+        Dim browser = New Visitor()
+        Dim response = browser.Register(Visitor.NewName())
         Assert.Equal(HttpStatusCode.Found, response.StatusCode)
         Assert.Equal("/", response.Headers.Location.OriginalString)
-        Assert.True(visitor.SignedIn())
-        Assert.Contains(">Logout</a>", visitor.Text("/"))
+        Assert.True(browser.SignedIn())
+        Assert.Contains(">Logout</a>", browser.Text("/"))
     End Sub
 
     <Fact>
@@ -33,11 +33,11 @@ Public Class AccountTests
 
     <Fact>
     Public Sub LogoutSignsOutAndGoesToTheSurveyLogin()
-        Dim visitor = New Visitor()
-        visitor.Register(Visitor.NewName())
-        Dim response = visitor.Post("/", "__EVENTTARGET", "ctl00$LoginStatus1$ctl00")
+        Dim browser = New Visitor()
+        browser.Register(Visitor.NewName())
+        Dim response = browser.Post("/", "__EVENTTARGET", "ctl00$LoginStatus1$ctl00")
         Assert.Equal("/WebForms/SurveyLogin.aspx", response.Headers.Location.OriginalString)
-        Assert.False(visitor.SignedIn())
-        Assert.Contains(">Login</a>", visitor.Text("/"))
+        Assert.False(browser.SignedIn())
+        Assert.Contains(">Login</a>", browser.Text("/"))
     End Sub
 End Class

@@ -82,6 +82,14 @@ Public Class Visitor
         Return Post("/Account/Register" & query, "ctl00$cp1$UserNameCtrl", name, "ctl00$cp1$Password", password, "ctl00$cp1$ConfirmPassword", password, "ctl00$cp1$RegisterButton", "Register")
     End Function
 
+    ''' <summary>
+    ''' Chooses the stand-in provider on the Login page and types the name into its form; answers where that leads.
+    ''' </summary>
+    Public Function SignInExternally(name As String) As HttpResponseMessage
+        Dim form = Post("/Account/Login", "provider", "StandIn").Headers.Location.OriginalString
+        Return Post(form, "userName", name)
+    End Function
+
     Public Function SignedIn() As Boolean
         Return Cookies.GetCookies(New Uri(SiteFixture.BaseUrl))(".AspNet.ApplicationCookie") IsNot Nothing
     End Function
