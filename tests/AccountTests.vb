@@ -14,9 +14,11 @@ Public Class AccountTests
     End Sub
 
     <Fact>
-    Public Sub RegisterGoesToALocalReturnUrl()
+    Public Sub RegisterGoesToALocalReturnUrlOnly()
         Dim response = New Visitor().Register(Visitor.NewName(), query:="?ReturnUrl=%2FWebForms%2FSurveyLogin.aspx")
         Assert.Equal("/WebForms/SurveyLogin.aspx", response.Headers.Location.OriginalString)
+        response = New Visitor().Register(Visitor.NewName(), query:="?ReturnUrl=%2F%2Fexample.com%2F")
+        Assert.Equal("/", response.Headers.Location.OriginalString)
     End Sub
 
     <Fact>
