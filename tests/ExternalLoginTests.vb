@@ -14,11 +14,15 @@ Public Class ExternalLoginTests
         Assert.Contains("value=""" & name & """", browser.Text(Page))
         Assert.Equal("/", browser.Post(Page, "ctl00$cp1$userName", name, "ctl00$cp1$LogIn", "Log in").Headers.Location.OriginalString)
         Assert.True(browser.SignedIn())
+        AssertALaterSignInIsAtOnce(name)
+    End Sub
 
-        Dim again = New Visitor()
-        again.SignInExternally(name)
-        Assert.Equal("/", again.Get(Page).Headers.Location.OriginalString)
-        Assert.True(again.SignedIn())
+    ' A new visitor whose external login is already linked goes home signed in, with no name form.
+    Private Shared Sub AssertALaterSignInIsAtOnce(name As String)
+        Dim later = New Visitor()
+        later.SignInExternally(name)
+        Assert.Equal("/", later.Get(Page).Headers.Location.OriginalString)
+        Assert.True(later.SignedIn())
     End Sub
 
     <Fact>
@@ -29,11 +33,7 @@ Public Class ExternalLoginTests
         browser.Register(local)
         browser.SignInExternally(external)
         Assert.Equal("/", browser.Get(Page).Headers.Location.OriginalString)
-
-        Dim later = New Visitor()
-        later.SignInExternally(external)
-        Assert.Equal("/", later.Get(Page).Headers.Location.OriginalString)
-        Assert.True(later.SignedIn())
+        AssertALaterSignInIsAtOnce(external)
     End Sub
 
     <Fact>
