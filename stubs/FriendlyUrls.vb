@@ -6,7 +6,6 @@ Imports System.Web.Routing
 Namespace Global.Microsoft.AspNet.FriendlyUrls
     Public Enum RedirectMode
         Off
-        Permanent
     End Enum
 
     Public Class FriendlyUrlSettings
