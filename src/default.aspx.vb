@@ -17,8 +17,10 @@ Public Class SurveyInfo
            
         ElseIf Session("SiteMode") = 2 Then
             lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle")
-            ' Only the Monday date comes from PIT_Date_Long; the Tuesday date is fixed text.
-            lbl_SurveyInfoText.Text = "Participating agencies will receive an email link to this survey on Monday, " & WebConfigurationManager.AppSettings("PIT_Date_Long") & ", and the survey will be active on Tuesday, February 9th. <br/> <br/>If you have any questions please contact: <br/> <br/>Survey Coordinator (coordinator@housingsurvey.example) <br/>  or <br/>  Survey Support (support@housingsurvey.example) "
+            ' The Tuesday is the day after the Monday in PIT_Date_Long (e.g. "February 8th, 2027").
+            Dim pitTuesday As Date = Date.ParseExact(WebConfigurationManager.AppSettings("PIT_Date_Long"), {"MMMM d'st', yyyy", "MMMM d'nd', yyyy", "MMMM d'rd', yyyy", "MMMM d'th', yyyy"}, CultureInfo.InvariantCulture, DateTimeStyles.None).AddDays(1)
+            Dim pitTuesdaySuffix As String = If(pitTuesday.Day \ 10 = 1 OrElse pitTuesday.Day Mod 10 = 0 OrElse pitTuesday.Day Mod 10 > 3, "th", {"st", "nd", "rd"}(pitTuesday.Day Mod 10 - 1))
+            lbl_SurveyInfoText.Text = "Participating agencies will receive an email link to this survey on Monday, " & WebConfigurationManager.AppSettings("PIT_Date_Long") & ", and the survey will be active on Tuesday, " & pitTuesday.ToString("MMMM d", CultureInfo.InvariantCulture) & pitTuesdaySuffix & ". <br/> <br/>If you have any questions please contact: <br/> <br/>Survey Coordinator (coordinator@housingsurvey.example) <br/>  or <br/>  Survey Support (support@housingsurvey.example) "
 
         ElseIf Session("SiteMode") = 1 Then
             lbl_SurveyInfoTitle.Text = WebConfigurationManager.AppSettings("SurveyYear") & " " & WebConfigurationManager.AppSettings("SurveyTitle")
