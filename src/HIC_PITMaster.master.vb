@@ -15,7 +15,7 @@ Partial Public Class HIC_PITMaster
 
     Protected Sub LoginStatus1_LoggedOut(sender As Object, e As EventArgs) Handles LoginStatus1.LoggedOut
         ' LoginStatus clears only the forms ticket; the sign-ins here are OWIN cookies.
-        Context.GetOwinContext().Authentication.SignOut("ApplicationCookie", "ExternalCookie")
+        Context.GetOwinContext().Authentication.SignOut(DefaultAuthenticationTypes.ApplicationCookie, DefaultAuthenticationTypes.ExternalCookie)
         ' After sign-out the user lands on the survey login page, not the account login page.
         Response.Redirect("~/WebForms/SurveyLogin.aspx")
     End Sub

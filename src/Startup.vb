@@ -7,11 +7,11 @@ Public Class Startup
         ' This cookie carries the local sign-in. Unauthenticated requests for protected resources
         ' are sent to /Account/Login.
         app.UseCookieAuthentication(New CookieAuthenticationOptions() With {
-            .AuthenticationType = "ApplicationCookie",
+            .AuthenticationType = DefaultAuthenticationTypes.ApplicationCookie,
             .LoginPath = New PathString("/Account/Login")
         })
         ' Holds the provider's identity between the provider callback and account linking.
-        app.UseExternalSignInCookie("ExternalCookie")
+        app.UseExternalSignInCookie(DefaultAuthenticationTypes.ExternalCookie)
         ' The stand-in external sign-in service from stubs/.
         app.Use(GetType(StandInSignInMiddleware), app, New StandInSignInOptions())
     End Sub
